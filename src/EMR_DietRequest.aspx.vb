@@ -60,7 +60,7 @@ Partial Class EMR_DietRequest
         Dt = Regrev.GetRequestbtPatient(Request("IpNo"), Request("Pt_No"), Request("DoCode"))
         If Dt.Rows.Count > 0 Then
             Me.DivRightSelected.Visible = True
-            rptPreviousPresc.DataSource = Dt.Select("", "REQDATE DESC")
+            rptPreviousPresc.DataSource = New DataView(Dt, "", "REQDATE DESC", DataViewRowState.CurrentRows)
             rptPreviousPresc.DataBind()
         Else
             rptPreviousPresc.DataSource = ""

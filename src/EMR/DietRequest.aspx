@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="DietRequest.aspx.vb" Inherits="EMR_DietRequest" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="DietRequest.aspx.vb" Inherits="EMR_DietRequest" %>
 
 <!DOCTYPE html>
 
@@ -496,7 +496,7 @@
                             <input type="text" id="txtstartDate" runat="server" class="Mandatory" name="txtstartdate" readonly="readonly" />
                                 </td>
                                 <td style="margin-right: 3%;">Requested Date&nbsp&nbsp
-                            <input readonly="readonly" type="text" id="txtrequestedDate" runat="server" name="txtRequestDate" style="" disabled="disabled" />
+                            <input readonly="readonly" type="text" id="txtrequestedDate" runat="server" name="txtRequestDate" style="" />
                                 </td>
                                 <td style="">
                                     <p>

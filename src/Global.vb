@@ -1,0 +1,6 @@
+Namespace ASP
+    ''' <summary>The application class that the page's designer file names.</summary>
+    Public Class global_asax
+        Inherits HttpApplication
+    End Class
+End Namespace
