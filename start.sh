@@ -9,7 +9,7 @@ mkdir -p "$run/tmp"
 
 # Debian packages: the host, Mono's web assemblies, nginx, PostgreSQL, npm
 need=()
-for p in mono-devel mono-fastcgi-server4 libmono-system-web-extensions4.0-cil nginx-light postgresql-15; do
+for p in mono-devel mono-fastcgi-server4 libmono-system-web-extensions4.0-cil nginx-light postgresql-15 curl; do
     dpkg -s "$p" >/dev/null 2>&1 || need+=("$p")
 done
 command -v npm >/dev/null || need+=(npm)

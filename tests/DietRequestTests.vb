@@ -46,6 +46,14 @@ Public Class DietRequestTests
         Web.PostBack("__EVENTTARGET", "btncancelreq")
     End Sub
 
+    ''' <summary>Saves a request, cancels it, and clicks its stop icon, the only way the page offers a stop.</summary>
+    Private Sub OpenStopBox()
+        SignIn()
+        Save("to stop")
+        Cancel(Rows()(0))
+        ClickIcon(Rows()(0).StopIcon)
+    End Sub
+
     Private Function Stored(ByVal Slno As String) As Dictionary(Of String, Object)
         Using Con As New NpgsqlConnection("Host=localhost;Database=emr;Username=emr;Password=emr"),
               Cmd As New NpgsqlCommand("SELECT * FROM diet_request WHERE drc_slno = @slno", Con)
@@ -110,10 +118,7 @@ Public Class DietRequestTests
 
     <Fact>
     Sub Stop_StoresStopDateRemarkAndDoctor()
-        SignIn()
-        Save("to stop")
-        Cancel(Rows()(0))
-        ClickIcon(Rows()(0).StopIcon)
+        OpenStopBox()
         Assert.Contains("$('#divstoprequest').show();", Web.Html)
         Web.PostBack("__EVENTTARGET", "btnstop", "txtstopDate", "13/12/2026", "txtstopremark", "discharged")
         Assert.Contains("ShowSuccess();cleardata();", Web.Html)
@@ -126,10 +131,7 @@ Public Class DietRequestTests
 
     <Fact>
     Sub Stop_WithoutDateOrRemark_ShowsItsMessage_AndStoresNothing()
-        SignIn()
-        Save("kept")
-        Cancel(Rows()(0))
-        ClickIcon(Rows()(0).StopIcon)
+        OpenStopBox()
         Web.PostBack("__EVENTTARGET", "btnstop", "txtstopDate", "", "txtstopremark", "discharged")
         Assert.Contains("ShowError('Error','Enter Stop Diet Date');", Web.Html)
         Assert.Contains("$('#divstoprequest').show();", Web.Html)
