@@ -48,6 +48,7 @@ Partial Class EMR_DietRequest
             End If
         Catch ex As Exception
             objfun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Failed to Save Diet Request');")
             Return False
         Finally
             RunScript("$('#btSave').removeAttr('disabled');")

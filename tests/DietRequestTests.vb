@@ -143,10 +143,11 @@ Public Class DietRequestTests
     End Sub
 
     <Fact>
-    Sub Save_ThatThrows_IsWrittenToLogFile()
+    Sub Save_ThatThrows_ShowsFailure_AndIsWrittenToLogFile()
         SignIn()
         Save(New String("x"c, 1001))
         Assert.DoesNotContain("ShowSuccess", Web.Html)
+        Assert.Contains("ShowError('Error','Failed to Save Diet Request');", Web.Html)
         Assert.Empty(Rows())
         Dim Src = AppContext.BaseDirectory
         Do Until Directory.Exists(Path.Combine(Src, "src", "App_Data"))
