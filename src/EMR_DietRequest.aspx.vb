@@ -96,7 +96,7 @@ Partial Class EMR_DietRequest
             RunScript("stopdateset();$('#divstoprequest').show();")
         End If
     End Sub
-    Protected Sub rptItemSelection_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.RepeaterItemEventArgs) Handles rptPreviousPresc.ItemDataBound
+    Protected Sub rptPreviousPresc_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.RepeaterItemEventArgs) Handles rptPreviousPresc.ItemDataBound
         Dim hidden As New System.Web.UI.HtmlControls.HtmlInputHidden
         Dim Cancelhid As New System.Web.UI.HtmlControls.HtmlInputHidden
         Dim reqtype As New System.Web.UI.HtmlControls.HtmlInputHidden
