@@ -58,7 +58,7 @@ Partial Class EMR_DietRequest
 
         Dim Dt As New DataTable
         Dim Regrev As New DietRequestBLL()
-        Dt = Regrev.GetRequestbtPatient(Request("IpNo"), Request("Pt_No"), Request("DoCode"))
+        Dt = Regrev.GetRequestByPatient(Request("IpNo"), Request("Pt_No"), Request("DoCode"))
         If Dt.Rows.Count > 0 Then
             Me.DivRightSelected.Visible = True
             rptPreviousPresc.DataSource = New DataView(Dt, "", "REQDATE DESC", DataViewRowState.CurrentRows)

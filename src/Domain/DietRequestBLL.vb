@@ -27,7 +27,7 @@ Namespace Cylaza.Mediware.CAS.Domain
         End Function
 
         ''' <summary>The patient's requests, with the columns the page shows.</summary>
-        Public Function GetRequestbtPatient(ByVal IpNo As String, ByVal PtNo As String, ByVal DoCode As String) As DataTable
+        Public Function GetRequestByPatient(ByVal IpNo As String, ByVal PtNo As String, ByVal DoCode As String) As DataTable
             Dim Dt As New DataTable
             Using Cmd = Command("SELECT drc_slno::text AS ""DRC_SLNO"", drd_reqdate AS ""REQDATE"", drd_startdate AS ""STARTDATE"", " &
                                 "drc_reqstatus AS ""DRC_REQSTATUS"", drc_reqremark AS ""DRC_REQREMARKS"", " &
